@@ -68,7 +68,7 @@ Module modModbusCommon
 
     Public Function MB_DataRec(ByVal Fehl As Integer, ByVal anzahl As Integer) As String
         Try
-            Dim Time1 As Single = CSng(Timer)
+            Dim Time1 As Single = CSng(DateAndTime.Timer)
             Dim InBuf1, InBuf2 As String
             Dim StrLen As Long
             Dim NCRCRec As Byte() 'als Byte entsprechend des WIN7-CRC Verfahrens
