@@ -103,6 +103,9 @@ Partial Public Class frmStart
         Dim IndName, myCmd, myAnz, Anzahl As String
         Dim BinString, slaveStr, slaveHex As String
 
+        ' Defaults for the counts; a unit that answers overrides them below.
+        txtAnzZellen.Text = "12"
+        txtAnzModule.Text = "1"
         For slavenumber = 1 To 4
             myCmd = "04002D0002" 'Version
             slaveHex = DezToByte2(slavenumber)
@@ -177,10 +180,6 @@ Partial Public Class frmStart
                         indBMS4.Text = "No CMC 4"
                 End Select
                 txtStartup.Text &= slaveStr & vbCrLf
-                ' Any unit not found resets these fields to 12 and 1, even if an earlier unit in
-                ' this loop set them. The last unit polled therefore decides the values.
-                txtAnzZellen.Text = "12"
-                txtAnzModule.Text = "1"
             End If  'check
             tblSlaves.Refresh()
         Next 'Schleife für 4 Slaves
@@ -262,7 +261,8 @@ Partial Public Class frmStart
         Try
             With Comm1
                 ' SerialPort puts this byte in place of any received byte that has a parity error.
-                .ParityReplace = &H3B
+                ' Mono does not implement this setter, so it is set on the .NET Framework only.
+                If Type.GetType("Mono.Runtime") Is Nothing Then .ParityReplace = &H3B
                 .PortName = cboComPort.Text
                 ' these are the defaults found in .net 3.5 but not in 2.0
                 .Parity = IO.Ports.Parity.None
@@ -462,22 +462,23 @@ Partial Public Class frmStart
     Private Sub TimerZyklus_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimerZyklus.Tick
         cmdWriteRTU_Click(sender, e)
     End Sub
-    Private Sub btnTimerOn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnTimerOn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTimerOn.Click
         ' The value is in seconds, so 2.5 gives 2500 ms. Timer.Interval must be at least 1, so a
         ' value of 0 throws.
         TimerZyklus.Interval = CInt(udZyklus.Value * 1000)
         TimerZyklus.Enabled = True
     End Sub
-    Private Sub btnTimerOff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnTimerOff_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTimerOff.Click
         TimerZyklus.Enabled = False
     End Sub
-    Private Sub udZyklus_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub udZyklus_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udZyklus.ValueChanged
         TimerZyklus.Interval = CInt(Val(udZyklus.Value) * 1000)
     End Sub
     Public Sub RefreshMonitorLabels()
         'Labels und Anzeigen neu scalieren
         Dim i, j As Integer
         j = Val(txtAnzZellen.Text)  'Anzahl Zellen. Es gibt max. 32
+        i = Val(txtAnzModule.Text)  'Anzahl Module
 
         If rbParallel.Checked Then
             txtSpannungGesamt.Text = Format(j * 4, "")

@@ -18,9 +18,9 @@ Partial Public Class frmStart
             Exit Sub
         End If
 
-        ' Reply chars 7 to 10 hold the relay register. Bits 1, 2 and 4 are relays 1 to 3, and the
-        ' fourth relay is bit &H10, not 8.
-        iRec = CInt(Mid(RecTelegr, 7, 4))
+        ' Reply chars 7 to 10 hold the relay register as hex. Bits 1, 2 and 4 are relays 1 to 3,
+        ' and the fourth relay is bit &H10, not 8.
+        iRec = CInt(Val("&H" & Mid(RecTelegr, 7, 4)))
         If (iRec And 1) = 1 Then
             lblRel1.BackColor = Color.Lime
             ' Setting Checked raises the CheckedChanged handlers. While service mode is on (button
@@ -485,9 +485,7 @@ Partial Public Class frmStart
         ' No file is opened between the two FreeFile calls, so mFileNr gets the same number as
         ' mLogFileNr.
         mFileNr = FreeFile()
-        ' "hh" is the 12-hour clock, so a file opened at 21:05 gets the same name as one opened at
-        ' 09:05 that day. OpenMode.Output then overwrites it.
-        strLogFilename = Format(Now, "yyyy_MM_dd_hh_mm") & ".LOG"
+        strLogFilename = Format(Now, "yyyy_MM_dd_HH_mm") & ".LOG"
 
         mLogFileNr = FreeFile()
         FileOpen(mLogFileNr, strLogFilename, OpenMode.Output)
