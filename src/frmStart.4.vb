@@ -708,7 +708,7 @@ Partial Public Class frmStart
 
         For i = 0 To dgrCellVolt.RowCount - 1
             For Adr = 0 To dgrCellVolt.ColumnCount - 1
-                dgrCellVolt.Rows(i).Cells(Adr).Value = ""
+                dgrCellVolt.Rows(i).Cells(Adr).Value = Nothing
                 dgrCellVolt.Rows(i).Cells(Adr).Style.BackColor = Color.White
             Next
         Next
