@@ -24,6 +24,8 @@ Public Class Device
         {&H40, 3675}, {&H44, 6}, {&H47, 17}, {&H49, Modules}, {&H50, 1}, {&H51, 2}, {&H52, 0}, {&H53, 777}}
     Private Shared Marshaller As Control
     Private ReadOnly Started As New List(Of Process)
+    ' The user's own start settings, given back when the tests end.
+    Private ReadOnly UserSettings(,) As String = GetAllSettings("BatteryMonitor", "Startup")
 
     Public Shared Function CellMillivolts(ByVal k As Integer) As Integer
         Return 3000 + 50 * k
@@ -78,6 +80,10 @@ Public Class Device
             Started_.Kill()
         Next
         Directory.Delete(Folder, True)
+        DeleteSetting("BatteryMonitor", "Startup")
+        For Row As Integer = 0 To If(UserSettings Is Nothing, -1, UserSettings.GetUpperBound(0))
+            SaveSetting("BatteryMonitor", "Startup", UserSettings(Row, 0), UserSettings(Row, 1))
+        Next
     End Sub
 
     ' Runs on the UI thread; the program's default instance frmStart belongs to that thread.
