@@ -1,4 +1,3 @@
-Imports System.Collections.Generic
 Imports System.IO
 Imports System.Threading
 Imports Program = BatteryMonitor06.My.MyProject
@@ -15,14 +14,6 @@ Public Class JobTests
     Private Shared Sub CallPrivate(ByVal F As frmStart, ByVal Name As String, ByVal Argument As String)
         GetType(frmStart).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {Argument})
     End Sub
-
-    Private Shared Function Words(ByVal Values As IEnumerable(Of Integer)) As String
-        Dim Result As String = ""
-        For Each Value As Integer In Values
-            Result &= Value.ToString("X4")
-        Next
-        Return Result
-    End Function
 
     Private Shared Function Volts(ByVal Millivolts As Integer) As String
         Return Format(Millivolts / 1000, "0.##")
@@ -170,7 +161,7 @@ Public Class JobTests
                        F.ntxtStart.Value = &H65
                        F.ntxtAnzahl.Value = 2
                        F.cmdWriteRTU.PerformClick()
-                       Dim Reply As String = "010404" & Words({Device.CellMillivolts(0), Device.CellMillivolts(1)})
+                       Dim Reply As String = "010404" & Device.CellMillivolts(0).ToString("X4") & Device.CellMillivolts(1).ToString("X4")
                        Assert.Equal("010400650002" & CalcCRC("010400650002") & vbCrLf, F.txtTermSend.Text)
                        Assert.Equal(Reply & CalcCRC(Reply) & vbCrLf, F.txtTermRec.Text)
                        F.cmdClearTerm.PerformClick()
