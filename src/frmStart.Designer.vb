@@ -1138,6 +1138,7 @@ Partial Class frmStart
         Me.dgrCellVolt.AllowUserToAddRows = False
         Me.dgrCellVolt.Location = New System.Drawing.Point(5, 5)
         Me.dgrCellVolt.Name = "dgrCellVolt"
+        Me.dgrCellVolt.RowTemplate.Height = 40
         Me.dgrCellVolt.Size = New System.Drawing.Size(1002, 195)
         '
         'btn1Lesen
