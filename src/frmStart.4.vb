@@ -27,7 +27,7 @@ Partial Public Class frmStart
             ' not White), each one sends a switch telegram for the state just read back.
             chkRelais1.Checked = True
         Else
-            lblRel1.BackColor = Color.DarkGray
+            lblRel1.BackColor = Color.Gray
             chkRelais1.Checked = False
         End If
 
@@ -35,7 +35,7 @@ Partial Public Class frmStart
             lblRel2.BackColor = Color.Lime
             chkRelais2.Checked = True
         Else
-            lblRel2.BackColor = Color.DarkGray
+            lblRel2.BackColor = Color.Gray
             chkRelais2.Checked = False
         End If
 
@@ -43,7 +43,7 @@ Partial Public Class frmStart
             lblRel3.BackColor = Color.Lime
             chkRelais3.Checked = True
         Else
-            lblRel3.BackColor = Color.DarkGray
+            lblRel3.BackColor = Color.Gray
             chkRelais3.Checked = False
         End If
 
@@ -51,7 +51,7 @@ Partial Public Class frmStart
             lblRel4.BackColor = Color.Lime
             chkRel4Time.Checked = True
         Else
-            lblRel4.BackColor = Color.DarkGray
+            lblRel4.BackColor = Color.Gray
             chkRel4Time.Checked = False
         End If
 

@@ -275,10 +275,10 @@ Public Class JobTests
                        Assert.Equal(Color.White, F.btnServiceOn.BackColor)
                        Assert.False(F.chkRelais1.Enabled)
                        ' Read back: relays 1 and 4 (status 11h) on, 2 and 3 off.
-                       Assert.Equal({Color.Lime, Color.DarkGray, Color.DarkGray, Color.Lime}, {F.lblRel1.BackColor, F.lblRel2.BackColor, F.lblRel3.BackColor, F.lblRel4.BackColor})
+                       Assert.Equal({Color.Lime, Color.Gray, Color.Gray, Color.Lime}, {F.lblRel1.BackColor, F.lblRel2.BackColor, F.lblRel3.BackColor, F.lblRel4.BackColor})
                        Assert.Equal(Color.Lime, F.picR1.BackColor)
-                       Click(F.lblRel1)
-                       Assert.Equal(Color.Gray, F.lblRel1.BackColor)
+                       Click(F.lblRel2)
+                       Assert.Equal(Color.Lime, F.lblRel2.BackColor)
                    End Sub)
     End Sub
 
