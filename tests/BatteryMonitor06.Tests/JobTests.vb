@@ -178,6 +178,7 @@ Public Class JobTests
                        For k As Integer = 0 To Device.Cells * Device.Modules - 1
                            Assert.Equal(Volts(Device.CellMillivolts(k)), F.dgrCellVolt.Rows(k \ Device.Cells).Cells(k Mod Device.Cells).Value)
                        Next
+                       Assert.True(F.dgrCellVolt.Rows(0).Height >= F.dgrCellVolt.DefaultCellStyle.Font.Height)
                        ' Cells 3, 4, 25 and 26 hold 3.15, 3.20, 4.25 and 4.30 V against the limits 3.20 and 4.25.
                        Dim Colour = Function(k As Integer) F.dgrCellVolt.Rows(k \ Device.Cells).Cells(k Mod Device.Cells).Style.BackColor
                        Assert.Equal({Color.Wheat, Color.LightGreen, Color.LightGreen, Color.Coral}, {Colour(3), Colour(4), Colour(25), Colour(26)})
