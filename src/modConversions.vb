@@ -26,10 +26,10 @@ Module modConversions
     Public Function DezLongToByte8(ByVal Zahl As Long) As String
         'Zahl als 4 Byte Hex zurückgeben
         If Zahl > 0 Then
-            Dim ZW As String = "000" & Hex(Zahl)
-            DezLongToByte8 = Right(ZW, 4)
+            Dim ZW As String = "0000000" & Hex(Zahl)
+            DezLongToByte8 = Right(ZW, 8)
         Else
-            DezLongToByte8 = "0000"
+            DezLongToByte8 = "00000000"
         End If
 
     End Function
@@ -115,7 +115,7 @@ Module modConversions
     Public Function DezAusHexWert(ByVal Zahl As String) As Long
         'Achtung: Zahl auf Bereich 8000-FFFF einschränken
         If Val(Zahl) < 0 Then
-            DezAusHexWert = 65535 + Val(Zahl)
+            DezAusHexWert = 65536 + Val(Zahl)
         Else
             DezAusHexWert = CLng(Val(Zahl))
         End If
@@ -192,6 +192,8 @@ Module modConversions
             Return TrennCR
         ElseIf PosCRLF = 1 Then
             TrennCR = "" 'Leere Zeichenkette
+        ElseIf PosCRLF = 0 Then
+            TrennCR = Trim(Eingang)
         Else
             TrennCR = Left(Eingang, PosCRLF - 1)
             TrennCR = Trim(TrennCR)
@@ -219,6 +221,8 @@ Module modConversions
             Return TrennSemi
         ElseIf PosSemi = 1 Then
             TrennSemi = "" 'Leere Zeichenkette
+        ElseIf PosSemi = 0 Then
+            TrennSemi = Trim(Eingang)
         Else
             TrennSemi = Left(Eingang, PosSemi - 1)
             TrennSemi = Trim(TrennSemi)

@@ -55,6 +55,9 @@ Public Class RuleTests
         Assert.Equal({"012C", "1170", "0000", "0000"}, {DezToByte4(300), DezToByte4(70000), DezToByte4(0), DezToByte4(-5)})
         Assert.Equal(Format(3.3, "0.##"), Calc_mV("0CE4"))
         Assert.Equal({"00000101", "11111111", "00000000"}, {DezToBin(5), DezToBin(300), DezToBin(-1)})
+        Assert.Equal({"00011170", "00000000"}, {DezLongToByte8(70000), DezLongToByte8(0)})
+        Assert.Equal(65535L, DezAusHexWert("&HFFFF"))
+        Assert.Equal("ab", TrennSemi(" ab "))
         Assert.Equal(CByte(&H1F), SetBitInByte(&HF, 5, 1))
         Assert.Equal(CByte(&H1E), SetBitInByte(&H1F, 1, 0))
     End Sub
