@@ -216,19 +216,18 @@ Partial Public Class frmStart
 
         'proof if BMSMaster is installed
         For i = 0 To 3
-            ' SlaveExist only ever holds 0 or 1, so Adr1 is always "01" and every present entry
-            ' repeats the same reads at that address.
+            ' Entry i is the unit at address i + 1.
             If SlaveExist(i) > 0 Then
-                Adr1 = Format(Hex(SlaveExist(i)), "")
+                Adr1 = Format(Hex(i + 1), "")
                 Adr1 = Strings.Right("00" & Adr1, 2)
-                ReadVoltStatus(SlaveExist(i))
+                ReadVoltStatus(i + 1)
                 StatusLabel1.Text = "Read Out Voltages"
 
                 ShowVolt()
                 StatusLabel1.Text = "Display Voltages"
 
                 StatusLabel1.Text = "Read Out Relay"
-                Dim iV As Integer = ReadRelaisStatus(SlaveExist(i))
+                Dim iV As Integer = ReadRelaisStatus(i + 1)
                 lblRelais.Text = Str(iV)
                 ShowRelaisStatus(4)
 

@@ -66,7 +66,7 @@ Module modModbusCommon
 
     End Sub
 
-    Public Function MB_DataRec(ByVal Fehl As Integer, ByVal anzahl As Integer) As String
+    Public Function MB_DataRec(ByRef Fehl As Integer, ByVal anzahl As Integer) As String
         Try
             Dim Time1 As Single = CSng(DateAndTime.Timer)
             Dim InBuf1, InBuf2 As String
@@ -95,7 +95,7 @@ Module modModbusCommon
                 NCRCRec(a) = CByte("&H" & Mid(MB_DataRec, 2 * a + 1, 2))
             Next a
             CRCStringCalced = CRC(NCRCRec, StrLen / 2)
-            If CRCStringRecieved <> CRCStringCalced Then Fehl = 2
+            If CRCStringRecieved <> CRCStringCalced Then Fehl = 2 Else Fehl = 0
 
         Catch ex As Exception
             MB_DataRec = ""
@@ -109,13 +109,13 @@ Module modModbusCommon
     ''' "3412" give channel "1234".
     ''' </summary>
     Public Sub MB_DataSelect(ByVal Data As Object, _
-                                ByVal Adr As Object, _
-                                ByVal Stat As Object, _
-                                ByVal channel As Object, _
-                                ByVal AD1 As Object, _
-                                ByVal AD2 As Object, _
-                                ByVal AD3 As Object, _
-                                ByVal CRC As Object)
+                                ByRef Adr As Object, _
+                                ByRef Stat As Object, _
+                                ByRef channel As Object, _
+                                ByRef AD1 As Object, _
+                                ByRef AD2 As Object, _
+                                ByRef AD3 As Object, _
+                                ByRef CRC As Object)
         Adr = Left(CStr(Data), 2)
         Stat = Mid(CStr(Data), 3, 2)
         channel = Mid(CStr(Data), 7, 2) & Mid(CStr(Data), 5, 2)

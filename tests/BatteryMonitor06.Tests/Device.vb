@@ -44,9 +44,7 @@ Public Class Device
             Lines.Add(Hex(Entry.Key) & " " & Entry.Value)
         Next
         File.WriteAllLines(Path.Combine(Folder, "registers.txt"), Lines)
-        StartPair(Port, Path.Combine(Folder, "ttyDEV"))
-        Started.Add(Process.Start("mono", "BmsDevice.exe " & Path.Combine(Folder, "ttyDEV") & " " & Path.Combine(Folder, "registers.txt") & " 1"))
-        Thread.Sleep(1500)
+        StartUnits(Port, "1")
         SaveSetting("BatteryMonitor", "Startup", "Portname", Port)
 
         Dim Ready As New ManualResetEvent(False)
@@ -60,6 +58,13 @@ Public Class Device
         UiThread.IsBackground = True
         UiThread.Start()
         Ready.WaitOne()
+    End Sub
+
+    ' The device stand-in answering Addresses on the other end of a pair whose end EndA the program opens.
+    Public Sub StartUnits(ByVal EndA As String, ByVal Addresses As String)
+        StartPair(EndA, EndA & "DEV")
+        Started.Add(Process.Start("mono", "BmsDevice.exe " & EndA & "DEV " & Path.Combine(Folder, "registers.txt") & " " & Addresses))
+        Thread.Sleep(1500)
     End Sub
 
     ' A socat pseudo-terminal pair whose two ends appear under the given paths.

@@ -13,10 +13,22 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub ModbusCrc_KnownFramesLowByteFirst()
+    Public Sub ModbusFrames_CrcAndFieldsLowByteFirst()
         Assert.Equal("840A", CalcCRC("010300000001"))
         Assert.Equal("31CA", CalcCRC("010400000001"))
         Assert.Equal("840A", CRC(New Byte() {1, 3, 0, 0, 0, 1, &HFF}, 6))
+        Dim Adr, Stat, Channel, AD1, AD2, AD3, Check As Object
+        MB_DataSelect("010334127856BC9AF0DEAB", Adr, Stat, Channel, AD1, AD2, AD3, Check)
+        Assert.Equal({"01", "03", "1234", "5678", "9ABC", "DEF0", "AB"}, {Adr, Stat, Channel, AD1, AD2, AD3, Check})
+    End Sub
+
+    ' Opens PortName on the Direkt tab, with CMC 1 marked present.
+    Private Shared Sub OpenWithUnitOne(ByVal F As frmStart, ByVal PortName As String)
+        F.Tab.SelectedTab = F.tabDirect
+        F.btnComClose.PerformClick()
+        F.cboComPort.Text = PortName
+        F.btnComOpen.PerformClick()
+        F.indBMS1.Text = "CMC 1"
     End Sub
 
     <Fact>
@@ -26,19 +38,16 @@ Public Class RuleTests
         Fixture.StartPair(Other, Path.Combine(Device.Folder, "ttyPeer"))
         Using Peer As New SerialPort(Path.Combine(Device.Folder, "ttyPeer"))
             Peer.Open()
-            Device.Run(Sub()
-                           F.Tab.SelectedTab = F.tabDirect
-                           F.btnComClose.PerformClick()
-                           F.cboComPort.Text = Other
-                           F.btnComOpen.PerformClick()
-                           F.indBMS1.Text = "CMC 1"
-                       End Sub)
-            Dim Answer As Task = Task.Run(Sub()
-                                              Do While Peer.BytesToRead < 8
-                                                  Threading.Thread.Sleep(20)
-                                              Loop
-                                              Peer.Write(New Byte() {1, 4, 2, 0, 5, &H12, &H34}, 0, 7)
-                                          End Sub)
+            Device.Run(Sub() OpenWithUnitOne(F, Other))
+            ' Answers the next request with a reply whose CRC is wrong.
+            Dim AnswerWithBadCrc As Func(Of Task) = Function() Task.Run(Sub()
+                                                                          Do While Peer.BytesToRead < 8
+                                                                              Threading.Thread.Sleep(20)
+                                                                          Loop
+                                                                          Peer.DiscardInBuffer()
+                                                                          Peer.Write(New Byte() {1, 4, 2, 0, 5, &H12, &H34}, 0, 7)
+                                                                      End Sub)
+            Dim Answer As Task = AnswerWithBadCrc()
             Assert.Equal("Checksum falsch" & vbLf, Device.Messages(Sub() F.cmdWriteRTU.PerformClick()))
             Answer.Wait()
             Device.Run(Sub()
@@ -46,7 +55,33 @@ Public Class RuleTests
                            Assert.Equal(CalcCRC("0104020005"), F.txtRecDataCRC2.Text & F.txtRecDataCRC3.Text)
                            Assert.Equal(5, CInt(F.dgvDataDezimal.Rows(0).Cells(0).Value))
                        End Sub)
+            ' The reading itself hands the mismatch to its caller.
+            Answer = AnswerWithBadCrc()
+            Dim Fehl As Integer
+            Device.Run(Sub()
+                           MB_WriteRTU("010400000001")
+                           MB_DataRec(Fehl, 0)
+                       End Sub)
+            Assert.Equal(2, Fehl)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub Monitor_ReadsEachPresentUnitAtItsAddress()
+        Dim F As frmStart = Device.NewForm()
+        Dim Two As String = Path.Combine(Device.Folder, "ttyTwo")
+        Fixture.StartUnits(Two, "1,2")
+        Device.Run(Sub()
+                       OpenWithUnitOne(F, Two)
+                       F.indBMS2.Text = "CMC 2"
+                       F.cmdClearTerm.PerformClick()
+                       F.Tab.SelectedTab = F.tabMon
+                       F.btn1Lesen.PerformClick()
+                       ' Unit 2's cells, relay status and error count.
+                       For Each Telegram As String In {"02040065" & (Device.Cells * Device.Modules).ToString("X4"), "020400280001", "020400440001"}
+                           Assert.Contains(vbCrLf & Telegram, F.txtTermSend.Text)
+                       Next
+                   End Sub)
     End Sub
 
     <Fact>
