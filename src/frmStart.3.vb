@@ -640,12 +640,11 @@ Partial Public Class frmStart
         If lblRel1.BackColor = Color.Gray Then
             ' Slave 1, function 16, register 0x002A, one register. Bit 0 switches relay 1, bit 1
             ' relay 2 and bit 2 relay 3.
-            SendStr = "0110002A0001020001"
+            SendStr = "0110002A000102" & DezToByte4(ReadRelaisStatus(1) Or 1)
             MB_SchreibLes(SendStr)
         Else
-            ' Switching off writes 0000 to the whole register, which also clears the bits of the
-            ' other relays.
-            SendStr = "0110002A0001020000"
+            ' Only this relay's bit changes; the others keep the state read from the unit.
+            SendStr = "0110002A000102" & DezToByte4(ReadRelaisStatus(1) And Not 1)
             MB_SchreibLes(SendStr)
         End If
         ' The colour follows the status read back from the unit, not the click, so a rejected
@@ -661,10 +660,10 @@ Partial Public Class frmStart
         Dim SendStr As String
         Dim state As Integer
         If lblRel2.BackColor = Color.Gray Then
-            SendStr = "0110002A0001020002"
+            SendStr = "0110002A000102" & DezToByte4(ReadRelaisStatus(1) Or 2)
             MB_SchreibLes(SendStr)
         Else
-            SendStr = "0110002A0001020000"
+            SendStr = "0110002A000102" & DezToByte4(ReadRelaisStatus(1) And Not 2)
             MB_SchreibLes(SendStr)
         End If
         state = ReadRelaisStatus(1)
@@ -679,10 +678,10 @@ Partial Public Class frmStart
         Dim SendStr As String
         Dim state As Integer
         If lblRel3.BackColor = Color.Gray Then
-            SendStr = "0110002A0001020004"
+            SendStr = "0110002A000102" & DezToByte4(ReadRelaisStatus(1) Or 4)
             MB_SchreibLes(SendStr)
         Else
-            SendStr = "0110002A0001020000"
+            SendStr = "0110002A000102" & DezToByte4(ReadRelaisStatus(1) And Not 4)
             MB_SchreibLes(SendStr)
         End If
         state = ReadRelaisStatus(1)

@@ -280,6 +280,7 @@ Public Class JobTests
                        Assert.Equal(Color.Lime, F.picR1.BackColor)
                        Click(F.lblRel2)
                        Assert.Equal(Color.Lime, F.lblRel2.BackColor)
+                       Assert.Equal(&H13, ReadRelaisStatus(1))
                    End Sub)
     End Sub
 
