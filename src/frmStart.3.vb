@@ -70,7 +70,7 @@ Partial Public Class frmStart
         ' This needs the port already opened above. Without it, all unit indicators are cleared.
         ShowStartUp()
 
-        Comm1.Parity = IO.Ports.Parity.Even
+        Comm1.Parity = IO.Ports.Parity.None
     End Sub
     Private Sub frmStart_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         'Beobachtung Form-Dimension

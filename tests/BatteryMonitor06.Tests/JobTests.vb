@@ -29,6 +29,7 @@ Public Class JobTests
                        Assert.EndsWith(String.Format(" Version {0}.{1:00}", GetType(frmStart).Assembly.GetName().Version.Major, GetType(frmStart).Assembly.GetName().Version.Minor), F.Text)
                        Assert.Equal(New Size(1100, 800), F.Size)
                        Assert.True(F.Comm1.IsOpen)
+                       Assert.Equal(IO.Ports.Parity.None, F.Comm1.Parity)
                        Assert.Equal(Device.Port, F.cboComPort.Text)
                        Assert.Equal(Color.LightGreen, F.picOpen.BackColor)
                        Assert.Equal(32, F.dgvParameter.RowCount)
