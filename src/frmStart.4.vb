@@ -521,6 +521,7 @@ Partial Public Class frmStart
         If SkNo > ActualSeconds Then
             ActualSeconds = SkNo
         Else
+            ActualSeconds = SkNo
             LogFileClose()
             mFileNr = FreeFile()
             LogFileOpen()

@@ -396,6 +396,17 @@ Public Class JobTests
         Assert.Equal({"Volt", " " & Device.Registers(&H44)}, {Fields(1), Fields(2)})
         Assert.Equal({CStr(Device.Registers(&H3F) / 1000), CStr(Device.Registers(&H3E) / 1000), CStr(Device.Registers(&H40) / 1000),
                       CStr(Device.Registers(&H29) / 10), CStr(Device.Registers(&H47)), CStr(Device.Registers(&H53))}, Fields.Skip(5).ToArray())
+
+        ' Past midnight the first tick starts a new file, and the next tick adds to it.
+        F = Device.NewForm()
+        Device.Messages(Sub() F.btnLog.PerformClick())
+        Dim Tick As Action = Sub() Device.Run(Sub() GetType(frmStart).GetMethod("timLogbuch_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {F, EventArgs.Empty}))
+        Device.Run(Sub() GetType(frmStart).GetField("ActualSeconds", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(F, 86399))
+        Tick()
+        Thread.Sleep(1500)
+        Tick()
+        Device.Run(Sub() F.Close())
+        Assert.Equal(2, File.ReadAllLines(Directory.GetFiles(LogFolder).Max()).Length)
     End Sub
 
     <Fact>
