@@ -136,8 +136,8 @@ Partial Public Class frmStart
 
     Private Sub lblHeader_Invalidated(ByVal sender As Object, ByVal e As System.Windows.Forms.InvalidateEventArgs) Handles lblHeader.Invalidated
         Dim STX1 As String
-        ' This covers the header alone, so whichever of the two events ran last decides txtCRC.
-        STX1 = ClearSpace(lblHeader.Text)
+        ' Header and data with spaces removed, as ShowCRC computes it.
+        STX1 = ClearSpace(lblHeader.Text & lblDaten.Text)
         txtCRC.Text = CalcCRC(STX1)
     End Sub
 

@@ -112,6 +112,7 @@ Public Class RuleTests
                        Assert.Equal("11 10 012C 0005", F.lblHeader.Text)
                        Assert.Equal("0A", F.lblBytes.Text)
                        F.ntxtAdr.Value = 1
+                       Assert.Equal(CalcCRC("0110012C0005" & StrDup(20, "0"c)), F.txtCRC.Text)
                        F.ntxtStart.Value = 0
                        F.ntxtAnzahl.Value = 1
                        F.cboFunc.SelectedIndex = 0
