@@ -358,6 +358,7 @@ Partial Public Class frmStart
                 End If
             Next
         Catch ex As Exception
+            FileClose(FP)
             MsgBox("Error reading file." + ex.Message)
         End Try
 

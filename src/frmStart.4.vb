@@ -348,8 +348,8 @@ Partial Public Class frmStart
         End If
 
         If Not Comm1.IsOpen Then
-            MsgBox("Timeraufruf hat keine Verbindung", MsgBoxStyle.Exclamation)
             timMonitor.Enabled = False
+            MsgBox("Timeraufruf hat keine Verbindung", MsgBoxStyle.Exclamation)
         End If
         ' The read still runs after a closed port is found, and btn1Lesen_Click stops on its own
         ' port check.
