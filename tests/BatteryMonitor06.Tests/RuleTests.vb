@@ -17,9 +17,9 @@ Public Class RuleTests
         Assert.Equal("840A", CalcCRC("010300000001"))
         Assert.Equal("31CA", CalcCRC("010400000001"))
         Assert.Equal("840A", CRC(New Byte() {1, 3, 0, 0, 0, 1, &HFF}, 6))
-        Dim Adr, Stat, Channel, AD1, AD2, AD3, Check As Object
-        MB_DataSelect("010334127856BC9AF0DEAB", Adr, Stat, Channel, AD1, AD2, AD3, Check)
-        Assert.Equal({"01", "03", "1234", "5678", "9ABC", "DEF0", "AB"}, {Adr, Stat, Channel, AD1, AD2, AD3, Check})
+        Dim Fields(6) As Object
+        MB_DataSelect("010334127856BC9AF0DEAB", Fields(0), Fields(1), Fields(2), Fields(3), Fields(4), Fields(5), Fields(6))
+        Assert.Equal({"01", "03", "1234", "5678", "9ABC", "DEF0", "AB"}, Fields)
     End Sub
 
     ' Opens PortName on the Direkt tab, with CMC 1 marked present.
