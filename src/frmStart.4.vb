@@ -135,10 +135,7 @@ Partial Public Class frmStart
     End Sub
 
     Private Sub lblHeader_Invalidated(ByVal sender As Object, ByVal e As System.Windows.Forms.InvalidateEventArgs) Handles lblHeader.Invalidated
-        Dim STX1 As String
-        ' Header and data with spaces removed, as ShowCRC computes it.
-        STX1 = ClearSpace(lblHeader.Text & lblDaten.Text)
-        txtCRC.Text = CalcCRC(STX1)
+        ShowCRC()
     End Sub
 
     Private Sub txtTermSend_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTermSend.TextChanged
@@ -518,14 +515,12 @@ Partial Public Class frmStart
         ' DateAndTime.Timer counts seconds since midnight. After midnight SkNo falls below
         ' ActualSeconds, and a new log file is started. A second tick in the same rounded second
         ' does the same.
-        If SkNo > ActualSeconds Then
-            ActualSeconds = SkNo
-        Else
-            ActualSeconds = SkNo
+        If SkNo <= ActualSeconds Then
             LogFileClose()
             mFileNr = FreeFile()
             LogFileOpen()
         End If
+        ActualSeconds = SkNo
 
         'Monitoring all cell-Voltages
         For i = 1 To dgrCellVolt.RowCount
