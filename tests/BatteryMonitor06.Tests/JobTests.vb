@@ -11,8 +11,8 @@ Public Class JobTests
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Target, {EventArgs.Empty})
     End Sub
 
-    Private Shared Sub CallPrivate(ByVal F As frmStart, ByVal Name As String, ByVal Argument As String)
-        GetType(frmStart).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {Argument})
+    Private Shared Sub CallPrivate(ByVal F As frmStart, ByVal Name As String, ByVal ParamArray Arguments() As Object)
+        GetType(frmStart).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, Arguments)
     End Sub
 
     Private Shared Function Volts(ByVal Millivolts As Integer) As String
@@ -400,11 +400,10 @@ Public Class JobTests
         ' Past midnight the first tick starts a new file, and the next tick adds to it.
         F = Device.NewForm()
         Device.Messages(Sub() F.btnLog.PerformClick())
-        Dim Tick As Action = Sub() Device.Run(Sub() GetType(frmStart).GetMethod("timLogbuch_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {F, EventArgs.Empty}))
         Device.Run(Sub() GetType(frmStart).GetField("ActualSeconds", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(F, 86399))
-        Tick()
+        Device.Run(Sub() CallPrivate(F, "timLogbuch_Tick", F, EventArgs.Empty))
         Thread.Sleep(1500)
-        Tick()
+        Device.Run(Sub() CallPrivate(F, "timLogbuch_Tick", F, EventArgs.Empty))
         Device.Run(Sub() F.Close())
         Assert.Equal(2, File.ReadAllLines(Directory.GetFiles(LogFolder).Max()).Length)
     End Sub
