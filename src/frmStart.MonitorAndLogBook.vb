@@ -76,15 +76,15 @@ Partial Public Class frmStart
     End Sub
 
     Public Sub ShowCRC()
-        Dim STX1 As String
-        Dim CRColan As String
+        Dim mystr As String
+        Dim crc As String
 
         ' The CRC covers header and data with spaces removed and is recomputed on every data
         ' change.
-        STX1 = lblHeader.Text & lblDaten.Text
-        STX1 = ClearSpace(STX1)
-        CRColan = CalcCRC(STX1)
-        txtCRC.Text = CRColan
+        mystr = lblHeader.Text & lblDaten.Text
+        mystr = ClearSpace(mystr)
+        crc = CalcCRC(mystr)
+        txtCRC.Text = crc
     End Sub
 
     Private Sub btnServiceOn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnServiceOn.Click

@@ -5,7 +5,7 @@ Imports System.IO.Ports 'Damit kann SerialPort ohne NameSpace verwendet werden
 Partial Public Class frmStart
     Inherits System.Windows.Forms.Form
 
-    Private Sub frmMain_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmStart_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Cleanup
         If comOpen Then
             Comm1.DiscardInBuffer()
@@ -99,7 +99,7 @@ Partial Public Class frmStart
             Exit Sub
         End If
 
-        Dim Check, NumberOfModules, NumberOfSlaves As Integer
+        Dim Check, NumberOfModules, NumberOfCells As Integer
         Dim IndName, myCmd, myAnz, Anzahl As String
         Dim BinString, slaveStr, slaveHex As String
 
@@ -131,10 +131,10 @@ Partial Public Class frmStart
                 Anzahl = "Anzahl Slaves = " & Mid(myAnz, 7, 4)
                 ' The second register of the reply is taken as the cell count. The first register
                 ' is shown only as raw hex.
-                NumberOfSlaves = Val("&H" & Mid(myAnz, 11, 4))
+                NumberOfCells = Val("&H" & Mid(myAnz, 11, 4))
 
-                myAnz = "Anzahl Zellen = " & Format(NumberOfSlaves, "")
-                If NumberOfSlaves > 0 Then txtAnzZellen.Text = Format(NumberOfSlaves, "")
+                myAnz = "Anzahl Zellen = " & Format(NumberOfCells, "")
+                If NumberOfCells > 0 Then txtAnzZellen.Text = Format(NumberOfCells, "")
                 txtStartup.Text = txtStartup.Text & Anzahl & vbCrLf
                 txtStartup.Text = txtStartup.Text & myAnz & vbCrLf
 

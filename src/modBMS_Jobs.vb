@@ -18,22 +18,22 @@ Module modBMS_Jobs
         Dim MB As String
         Dim Cmd1 As String = "0065"
         Dim AnzAll, AnzReg As Integer
-        Dim Anz4OByte, ANZ4OWord1, ANZ4OWord2 As String
+        Dim AnzAllHex, sSlaveFunc, sSlaveAdr As String
         Dim AnzZellen As Integer = CInt(Val(frmStart.txtAnzZellen.Text))
         Dim AnzModule As Integer = CInt(Val(frmStart.txtAnzModule.Text))
         AnzAll = (AnzZellen * AnzModule)
         ' Register count as four hex digits: 16 cells times 4 modules gives "0040".
-        Anz4OByte = "000" & Hex(AnzAll)
-        Anz4OByte = Right(Anz4OByte, 4)
+        AnzAllHex = "000" & Hex(AnzAll)
+        AnzAllHex = Right(AnzAllHex, 4)
 
 
-        ANZ4OWord2 = Format(Hex(Slave), "")
-        ANZ4OWord2 = Right("00" & ANZ4OWord2, 2)
-        ANZ4OWord1 = ANZ4OWord2 & "04"
+        sSlaveAdr = Format(Hex(Slave), "")
+        sSlaveAdr = Right("00" & sSlaveAdr, 2)
+        sSlaveFunc = sSlaveAdr & "04"
 
-        MB = ANZ4OWord1
+        MB = sSlaveFunc
         MB &= Cmd1
-        MB &= Anz4OByte
+        MB &= AnzAllHex
         MB_SchreibLes(MB)
     End Sub
 
