@@ -58,7 +58,6 @@ Partial Public Class frmStart
     Private Sub ColorizeCellVolt()
         Dim Reihe As Integer
         Dim Spalte As Integer
-        Dim Value As Single = 3.9
 
         ' The order of the checks sets the colour: below the lower limit is wheat, otherwise
         ' green, then above the upper limit overrides with coral, and an empty cell overrides all
@@ -372,7 +371,6 @@ Partial Public Class frmStart
         If sfdParamFile.ShowDialog = Windows.Forms.DialogResult.OK Then
             ParamFileSave(sfdParamFile.FileName)
             StatusLabel1.Text = "File saved:  " & sfdParamFile.FileName
-            Dim Name As String = ofdParamFile.FileName
 
             ' Clears the stored start file entry after a save.
             SaveSetting("BatteryMonitor", "Startup", "Startfile", "")

@@ -29,7 +29,6 @@ Partial Public Class frmStart
         Me.Text = Me.Text & String.Format(" Version {0}.{1:00}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor)
 
         Dim filename As String
-        Dim myDate As Date = Now
         ' Restore the window state
 
         Me.Left = GetSetting("BatteryMonitor", "Startup", "Left", "0")
@@ -49,7 +48,6 @@ Partial Public Class frmStart
         ToolTip1.SetToolTip(btnNewPort, "Sucht alle vorhandenen seriellen Com-Schnittstelle. Port aufblättern und alle Schnittstellen anzeigen")
 
         btnNewPort_Click(sender, e) 'Suche und gefundene Schnittstellen anzeigen
-        Dim strVersion As String = String.Format(" Version {0}.{1:00}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor)
         filename = GetSetting("BatteryMonitor", "Startup", "Startfile", "WERKSDATEN.INI")
 
         ' Setting the index raises SelectedIndexChanged, which writes the function code into the
@@ -100,7 +98,7 @@ Partial Public Class frmStart
         End If
 
         Dim Check, NumberOfModules, NumberOfCells As Integer
-        Dim IndName, myCmd, myAnz, Anzahl As String
+        Dim myCmd, myAnz, Anzahl As String
         Dim BinString, slaveStr, slaveHex As String
 
         ' Defaults for the counts; a unit that answers overrides them below.
@@ -164,7 +162,6 @@ Partial Public Class frmStart
                 If NumberOfModules > 0 Then txtAnzModule.Text = Format(NumberOfModules, "")
             Else
                 slaveStr = "CMC " & Format(slavenumber, "") & " not found"
-                IndName = "indBMS" & Format(slavenumber, "")
                 Select Case slavenumber
                     Case 1
                         indBMS1.BackColor = Color.LightGray
@@ -472,7 +469,7 @@ Partial Public Class frmStart
         TimerZyklus.Enabled = False
     End Sub
     Private Sub udZyklus_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles udZyklus.ValueChanged
-        TimerZyklus.Interval = CInt(Val(udZyklus.Value) * 1000)
+        TimerZyklus.Interval = CInt(udZyklus.Value * 1000)
     End Sub
     Public Sub RefreshMonitorLabels()
         'Labels und Anzeigen neu scalieren
@@ -503,7 +500,7 @@ Partial Public Class frmStart
         Dim strByte, newByte As String
         Dim wert As Integer
         wert = CInt(ntxtAdr.Value)
-        newByte = DezToByte2(Val(wert))
+        newByte = DezToByte2(wert)
         newByte &= " "
         strByte = lblHeader.Text
         Mid(strByte, 1, 3) = newByte
@@ -517,7 +514,7 @@ Partial Public Class frmStart
         Dim strByte, newByte As String
         Dim wert As Integer
         wert = CInt(ntxtStart.Value)
-        newByte = DezToByte4(Val(wert))
+        newByte = DezToByte4(wert)
         newByte &= " "
         strByte = lblHeader.Text
         ' The header layout is slave (1-3), function (4-6), start register (7-11) and register
@@ -532,12 +529,11 @@ Partial Public Class frmStart
     Private Sub ntxtAnzahl_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ntxtAnzahl.ValueChanged
         'Längenangabe gültig für alles. Andere Funktioncodes kennen die Längenangabe nicht
         Dim strByte, newByte As String
-        Dim wert0, wert As Integer
-        wert0 = CInt(ntxtAnzahl.Value)
+        Dim wert As Integer
         BuildGridDataSend()
 
         wert = CInt(ntxtAnzahl.Value)
-        newByte = DezToByte4(Val(wert))
+        newByte = DezToByte4(wert)
         newByte &= " "
         strByte = lblHeader.Text
         ' The length of 4 truncates the trailing space of newByte, so the count field does not
@@ -624,9 +620,7 @@ Partial Public Class frmStart
         mstr = MB_DataRec(ErrFunc, ByteMenge)
     End Sub
     Private Sub btnWerkseinstellung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnWerkseinstellung.Click
-        Dim i As Integer
         Dim Antwort As MsgBoxResult
-        i = dgvParameter.RowCount
         Antwort = MsgBox("Daten gesichert? Wirklich alle Werte überschreiben? ", MsgBoxStyle.YesNo)
         If Antwort = MsgBoxResult.Yes Then
             StatusLabel1.Text = "Werksdaten einlesen:  " & ofdParamFile.FileName
