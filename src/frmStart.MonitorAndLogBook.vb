@@ -160,7 +160,6 @@ Partial Public Class frmStart
     Handles dgvDataRec.CellValueChanged
         Dim i, j, CellNr As Integer
         Dim Za, Sp As Integer
-        Dim StrZa, StrVolt As String
 
         Za = 4
         Sp = 4
@@ -300,9 +299,6 @@ Partial Public Class frmStart
     End Sub
 
     Private Sub btnZLesen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnZLesen.Click
-        Dim DigiSpal As String
-        Dim LampenSpal As String
-        Dim i As Integer
         Dim SlaveExist() As Integer = New Integer(4) {}
 
         If Not Comm1.IsOpen Then
@@ -502,11 +498,9 @@ Partial Public Class frmStart
         Dim LogInfos As String
         Dim LogInfos1 As String
         Dim LogInfos2 As String
-        Dim Volt As String
         Dim Volt1 As String
         Dim StrVolt As String
         Dim iVolt As Integer
-        Dim times As Double
 
         ' Record layout: time;Volt; errors;status;relays;max;min;mean;voltage;current;CC, ended by
         ' CRLF.
@@ -573,7 +567,7 @@ Partial Public Class frmStart
     End Sub
 
     Private Sub ShowOverView()
-        Dim AnzMod, AnzZel, VoltEin, ampEin As Integer
+        Dim AnzMod, AnzZel As Integer
         Dim ampGes As Integer
 
         ' Gets the parameter information into the configuration box

@@ -354,7 +354,7 @@ Partial Public Class frmStart
         Dim ErrFunc, ByteMenge As Integer
         Dim CRCoriginal, CRCrechnen, myString, mystr, StrLength As String
         Dim Dataset() As Byte
-        Dim DataStr, strout As String
+        Dim strout As String
         Dim strByte As String
         Dim i As Integer
         Dim ZeilenAnzahl, j, k, Spalte, AnzahlReadBytes, AnzahlReadWords As Integer

@@ -17,7 +17,7 @@ Module modBMS_Jobs
     Public Sub ReadVoltStatus(ByVal Slave As Integer)
         Dim MB As String
         Dim Cmd1 As String = "0065"
-        Dim AnzAll, AnzReg As Integer
+        Dim AnzAll As Integer
         Dim AnzAllHex, sSlaveFunc, sSlaveAdr As String
         Dim AnzZellen As Integer = CInt(Val(frmStart.txtAnzZellen.Text))
         Dim AnzModule As Integer = CInt(Val(frmStart.txtAnzModule.Text))
@@ -48,7 +48,7 @@ Module modBMS_Jobs
         Dim ZZ As String
         Dim TeilST As String
         Dim T1, T2 As Integer
-        Dim CT, ZZt As Integer
+        Dim CT As Integer
         Dim ByteCount As Integer = CInt(Val("&H" & Mid(ZW, 5, 2)))
         ' Cuts the CRC (last 4 characters), then address, function and byte count (first 6); a
         ' reply under 10 characters raises an error.
@@ -59,7 +59,6 @@ Module modBMS_Jobs
         T1 = frmStart.dgrCellVolt.RowCount
         T2 = frmStart.dgrCellVolt.ColumnCount
         Dim anzz As Integer = CInt(ByteCount / 4)
-        Dim S As String
         I = 1
         CT = 1
         For J = 0 To T1 - 1
@@ -76,7 +75,7 @@ Module modBMS_Jobs
     End Sub
 
     Public Sub ShowCellStatus()
-        Dim MB, TeilST As String
+        Dim MB As String
         Dim R1(16) As Integer
 
         MB = "0104012D0010"

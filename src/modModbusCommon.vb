@@ -41,8 +41,6 @@ Module modModbusCommon
         Dim ToSend2 As String
         Dim ToSendNumber As String
         Dim ToSendString As String
-        Dim HH As String
-        Dim HHAscii As String
 
         ToSend = CInt(Len(Data) / 2)
         Dim OutBuf1(ToSend - 1) As Byte
@@ -69,12 +67,10 @@ Module modModbusCommon
     Public Function MB_DataRec(ByRef Fehl As Integer, ByVal anzahl As Integer) As String
         Try
             Dim Time1 As Single = CSng(DateAndTime.Timer)
-            Dim InBuf1, InBuf2 As String
             Dim StrLen As Long
             Dim NCRCRec As Byte() 'als Byte entsprechend des WIN7-CRC Verfahrens
             Dim CRCStringRecieved As String
             Dim CRCStringCalced As String
-            Dim I As Integer
             Dim a As Double
             Fehl = 1
             anzahl = 0
@@ -175,7 +171,7 @@ Module modModbusCommon
     Public Sub MB_SchreibLes(ByVal MBString)
 
         Dim Fehl, Anzahl As Integer, Feedback As String
-        Dim MB, MBRec As String
+        Dim MBRec As String
         Fehl = 0
         Feedback = ""
         ' Cleared first so that callers reading lblReceive_Direct see an empty reply instead of
