@@ -298,14 +298,12 @@ Partial Public Class frmStart
     Private Sub ParamFileRead(ByVal DateiName As String)
         Dim FP, LengthF, i As Integer
         Dim Feldname, Value, Phys As String
-        Dim MyFile, temp As String
+        Dim temp As String
         Dim SplitVec(3) As String
         ' Holds at most 101 lines; a longer file raises an index error, which the Catch below
         ' reports, and nothing is loaded.
         Dim Ln(100) As Object
         Dim NumberOfLines As Integer = 0
-
-        MyFile = ""
 
         FP = FreeFile()
         Try
@@ -316,7 +314,6 @@ Partial Public Class frmStart
             Do Until EOF(FP)
                 temp = LineInput(FP)
                 Ln(NumberOfLines) = temp
-                MyFile = MyFile + temp & vbCrLf
                 NumberOfLines = NumberOfLines + 1
             Loop
             FileClose(FP)

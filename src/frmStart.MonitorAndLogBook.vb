@@ -159,10 +159,6 @@ Partial Public Class frmStart
     Private Sub dgvDataRec_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) _
     Handles dgvDataRec.CellValueChanged
         Dim i, j, CellNr As Integer
-        Dim Za, Sp As Integer
-
-        Za = 4
-        Sp = 4
 
         For j = 1 To dgvDataRec.ColumnCount - 1
             For i = 1 To dgvDataRec.RowCount - 1

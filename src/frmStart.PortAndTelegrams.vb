@@ -190,7 +190,6 @@ Partial Public Class frmStart
         ' reply.
         System.Threading.Thread.Sleep(500) 'wait 0,5 Sekunden, dann sind alle Daten angekommen
 
-        Dim myCmd As String = "" 'Befehlsstring
         Dim i As Integer
         Dim HStr, DatenStr As String
         ' The array has BytesToRead + 1 elements, because the VB bound is inclusive.

@@ -48,7 +48,6 @@ Module modBMS_Jobs
         Dim ZZ As String
         Dim TeilST As String
         Dim T1, T2 As Integer
-        Dim CT As Integer
         Dim ByteCount As Integer = CInt(Val("&H" & Mid(ZW, 5, 2)))
         ' Cuts the CRC (last 4 characters), then address, function and byte count (first 6); a
         ' reply under 10 characters raises an error.
@@ -58,9 +57,7 @@ Module modBMS_Jobs
 
         T1 = frmStart.dgrCellVolt.RowCount
         T2 = frmStart.dgrCellVolt.ColumnCount
-        Dim anzz As Integer = CInt(ByteCount / 4)
         I = 1
-        CT = 1
         For J = 0 To T1 - 1
             For K = 1 To T2
 
@@ -76,7 +73,6 @@ Module modBMS_Jobs
 
     Public Sub ShowCellStatus()
         Dim MB As String
-        Dim R1(16) As Integer
 
         MB = "0104012D0010"
         MB_SchreibLes(MB)

@@ -147,14 +147,12 @@ Module modConversions
         Dim I As Integer
         Dim TT1 As String = ""
         Dim T As String
-        Dim U As Integer
         Dim C As String
         If Len(Les) > 0 Then
             For I = 1 To Len(Les) Step 2
                 T = Mid(Les, I, 2)
                 TT1 = TT1 & Chr(CInt("&H" & T))
             Next
-            U = I
             C = TT1
         Else
             C = ""

@@ -7,7 +7,6 @@ Module modModbusCommon
     Public Const PARACOUNT As Integer = 32 'max 32 Devices
     Public CancelSend As Integer
 
-    Private WithEvents ex As Object
     ''' <summary>
     ''' Sends Data with its CRC, then waits about one second in a busy loop for the first byte;
     ''' returns 1 if bytes arrived, 0 on timeout.
@@ -38,13 +37,10 @@ Module modModbusCommon
     Public Sub MB_BytesSend(ByVal Data As String)
         Dim ToSend As Integer
         Dim u1 As Integer
-        Dim ToSend2 As String
         Dim ToSendNumber As String
-        Dim ToSendString As String
 
         ToSend = CInt(Len(Data) / 2)
         Dim OutBuf1(ToSend - 1) As Byte
-        ToSend2 = ""
         ' Stale bytes are discarded so that the next reply read belongs to this request.
         frmStart.Comm1.DiscardInBuffer()
         frmStart.Comm1.DiscardOutBuffer()
@@ -52,8 +48,6 @@ Module modModbusCommon
         For u1 = 1 To ToSend
             ToSendNumber = "&H" + Mid(Data, 2 * u1 - 1, 2)
             OutBuf1(u1 - 1) = CByte(Val(ToSendNumber))
-            ToSendString = Chr(CInt(ToSendNumber))
-            ToSend2 = ToSend2 & ToSendString
 
         Next u1
 
@@ -66,7 +60,6 @@ Module modModbusCommon
 
     Public Function MB_DataRec(ByRef Fehl As Integer, ByVal anzahl As Integer) As String
         Try
-            Dim Time1 As Single = CSng(DateAndTime.Timer)
             Dim StrLen As Long
             Dim NCRCRec As Byte() 'als Byte entsprechend des WIN7-CRC Verfahrens
             Dim CRCStringRecieved As String
@@ -170,10 +163,9 @@ Module modModbusCommon
 
     Public Sub MB_SchreibLes(ByVal MBString)
 
-        Dim Fehl, Anzahl As Integer, Feedback As String
+        Dim Fehl, Anzahl As Integer
         Dim MBRec As String
         Fehl = 0
-        Feedback = ""
         ' Cleared first so that callers reading lblReceive_Direct see an empty reply instead of
         ' the previous one when nothing arrives.
         frmStart.lblReceive_Direct.Text = ""
