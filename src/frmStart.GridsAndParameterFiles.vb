@@ -298,7 +298,6 @@ Partial Public Class frmStart
     Private Sub ParamFileRead(ByVal DateiName As String)
         Dim FP, LengthF, i As Integer
         Dim Feldname, Value, Phys As String
-        Dim temp As String
         Dim SplitVec(3) As String
         ' Holds at most 101 lines; a longer file raises an index error, which the Catch below
         ' reports, and nothing is loaded.
@@ -312,8 +311,7 @@ Partial Public Class frmStart
             'Read in all lines
             NumberOfLines = 0
             Do Until EOF(FP)
-                temp = LineInput(FP)
-                Ln(NumberOfLines) = temp
+                Ln(NumberOfLines) = LineInput(FP)
                 NumberOfLines = NumberOfLines + 1
             Loop
             FileClose(FP)

@@ -18,7 +18,7 @@ Module modBMS_Jobs
         Dim MB As String
         Dim Cmd1 As String = "0065"
         Dim AnzAll As Integer
-        Dim AnzAllHex, sSlaveFunc, sSlaveAdr As String
+        Dim AnzAllHex, sSlaveAdr As String
         Dim AnzZellen As Integer = CInt(Val(frmStart.txtAnzZellen.Text))
         Dim AnzModule As Integer = CInt(Val(frmStart.txtAnzModule.Text))
         AnzAll = (AnzZellen * AnzModule)
@@ -29,9 +29,8 @@ Module modBMS_Jobs
 
         sSlaveAdr = Format(Hex(Slave), "")
         sSlaveAdr = Right("00" & sSlaveAdr, 2)
-        sSlaveFunc = sSlaveAdr & "04"
 
-        MB = sSlaveFunc
+        MB = sSlaveAdr & "04"
         MB &= Cmd1
         MB &= AnzAllHex
         MB_SchreibLes(MB)
